@@ -24,6 +24,7 @@ Partial Class frmMain
     Private Sub InitializeComponent()
         Me.picKumamon = New System.Windows.Forms.PictureBox
         Me.cmdOption = New System.Windows.Forms.Button
+        Me.lblStatus = New System.Windows.Forms.Label
         CType(Me.picKumamon, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -46,11 +47,19 @@ Partial Class frmMain
         Me.cmdOption.Text = "オプション(&O)"
         Me.cmdOption.UseVisualStyleBackColor = True
         '
+        'lblStatus
+        '
+        Me.lblStatus.Location = New System.Drawing.Point(152, 60)
+        Me.lblStatus.Name = "lblStatus"
+        Me.lblStatus.Size = New System.Drawing.Size(356, 80)
+        Me.lblStatus.TabIndex = 2
+        '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 15.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(518, 152)
+        Me.Controls.Add(Me.lblStatus)
         Me.Controls.Add(Me.cmdOption)
         Me.Controls.Add(Me.picKumamon)
         Me.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
@@ -65,4 +74,5 @@ Partial Class frmMain
     End Sub
     Friend WithEvents picKumamon As System.Windows.Forms.PictureBox
     Friend WithEvents cmdOption As System.Windows.Forms.Button
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
 End Class
