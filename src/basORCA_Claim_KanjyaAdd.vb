@@ -59,7 +59,7 @@ Module basORCA_Claim_KanjyaAdd
     '*  備考      :
     '****************************************************************
     Function Put_OutFile() As String
-        Dim ioFile As IO.StreamWriter
+        Dim ioFile As IO.StreamWriter = Nothing
         Dim intRtn As Integer = 0
         Dim strFilePath As String = ""
         Dim strWriteData, strWBirth, strWKana, strWsex As String
@@ -112,6 +112,8 @@ Module basORCA_Claim_KanjyaAdd
             intRtn = 0
         Catch ex As Exception
             intRtn = -1
+        Finally
+            If ioFile IsNot Nothing Then ioFile.Dispose()
         End Try
 
         Return intRtn
@@ -182,9 +184,13 @@ Module basORCA_Claim_KanjyaAdd
                     ' orderTime.
                     strNowClaimKubun = strWData.Substring(intpos1 + 33, intpos2 - intpos1 - 33 - 2).Trim
 
-                    intpos1 = strWData.IndexOf("<claim:registTime=")
-                    intpos2 = strWData.IndexOf("claim:admitFlag=", intpos1 + 1)
-                    strNowClaimCretaeTime = strWData.Substring(intpos1 + 20, intpos2 - intpos1 - 20 - 2).Trim
+                    ' registTime is an attribute of the same tag; the offset 18 is "claim:registTime="
+                    ' plus its opening quote, and the value runs to the closing quote.
+                    intpos1 = strWData.IndexOf("claim:registTime=", intpos1 + 1)
+                    If intpos1 > 0 Then
+                        intpos2 = strWData.IndexOf("""", intpos1 + 18)
+                        strNowClaimCretaeTime = strWData.Substring(intpos1 + 18, intpos2 - intpos1 - 18).Trim
+                    End If
 
                 End If
 

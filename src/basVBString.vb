@@ -2,7 +2,7 @@ Module basVBString
     Public Function WAKO_LeftB(ByVal stTarget As String, ByVal iByteSize As Integer) As String
         Dim s_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
         Dim sbtTemp() As Byte = s_JIS.GetBytes(stTarget)
-        WAKO_LeftB = s_JIS.GetString(sbtTemp, 0, iByteSize)
+        WAKO_LeftB = s_JIS.GetString(sbtTemp, 0, Math.Min(iByteSize, sbtTemp.Length))
     End Function
 
     Public Function WAKO_LenB(ByVal stTarget As String) As Integer
@@ -28,13 +28,14 @@ Module basVBString
         Dim s_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
         Dim sbtTemp() As Byte = s_JIS.GetBytes(stTarget)
         ' iStart is 1-based, like VB's Mid: MidB("ABCD", 2, 2) returns "BC". A range that runs
-        ' past the byte length makes GetString throw.
-        WAKO_MidB = s_JIS.GetString(sbtTemp, iStart - 1, iByteSize)
+        ' past the byte length ends at the last byte.
+        WAKO_MidB = s_JIS.GetString(sbtTemp, iStart - 1, Math.Min(iByteSize, sbtTemp.Length - iStart + 1))
     End Function
 
     Public Function WAKO_RightB(ByVal stTarget As String, ByVal iByteSize As Integer) As String
         Dim s_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
         Dim sbtTemp() As Byte = s_JIS.GetBytes(stTarget)
+        iByteSize = Math.Min(iByteSize, sbtTemp.Length)
         WAKO_RightB = s_JIS.GetString(sbtTemp, sbtTemp.Length - iByteSize, iByteSize)
     End Function
 End Module

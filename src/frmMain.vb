@@ -47,7 +47,7 @@ Public Class frmMain
                 lsnOrca.Start()
                 strListen = "ポート " & intPortNumber & " で受信待ち"
                 Accept_Orca(lsnOrca)
-            Catch ex As Net.Sockets.SocketException
+            Catch ex As Exception
                 lsnOrca = Nothing
                 strListen = "ポート " & intPortNumber & " を開けません:" & ex.Message
             End Try

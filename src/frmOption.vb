@@ -28,12 +28,12 @@ Public Class frmOption
         Dim intResult As Integer = 0
         Dim bln As Boolean
 
-        ' An empty port box keeps the previous port. Text that is not numeric stores 0, which the
-        ' load step shows as a blank box.
+        ' An empty port box keeps the previous port. Text that is not a whole number in Integer
+        ' range stores 0, which the load step shows as a blank box.
         If txtPortNumber.Text.Length > 0 Then
             bln = IsNumeric(txtPortNumber.Text)
             If bln = True Then
-                intPortNumber = Integer.Parse(txtPortNumber.Text)
+                Integer.TryParse(txtPortNumber.Text, intPortNumber)
             Else
                 intPortNumber = 0
             End If

@@ -86,4 +86,14 @@ Public Class frmMainTests
         Assert.Empty(IO.Directory.GetFiles(IO.Path.GetDirectoryName(strOut), "*", IO.SearchOption.AllDirectories))
     End Sub
 
+    <Fact>
+    Public Sub PortOutOfRangeIsShownInLabel()
+        intPortNumber = 70000
+        Put_Sys()
+        Using frmBad As New frmMain
+            frmBad.Show()
+            Assert.Contains("70000 を開けません", frmBad.lblStatus.Text)
+        End Using
+    End Sub
+
 End Class

@@ -28,7 +28,10 @@ Public Class frmOptionTests
             Assert.Equal({"9123", "3-UTF-8", "/tmp/出力", "KANJYA", "TXT"}, _
                          {frm.txtPortNumber.Text, frm.cmbEncode.Text, frm.txtForderName.Text, frm.txtFileName.Text, frm.txtExtention.Text})
             Assert.True(frm.optName2.Checked)
+            frm.txtPortNumber.Text = "1.5"
+            frm.cmdSave.PerformClick()
         End Using
+        Assert.Equal(0, intPortNumber)
         IO.File.Delete(strIni)
     End Sub
 
