@@ -3,7 +3,7 @@ Module basORCA_Claim_KanjyaAdd
     Public intEncode As Integer
     Public strNowkanjyaCode, strNowkanjyaKana, strNowKanjyaName, strNowKanjyaSex, strNowKanjyaBirth As String
 
-    Public strNowClaimKubun, strNowClaimCretaeTime As String
+    Public strNowClaimKubun, strNowClaimCreateTime As String
     Public strOutForder As String = ""
     Public strFileType As String = "1"
     Public strFileName As String = ""
@@ -173,7 +173,7 @@ Module basORCA_Claim_KanjyaAdd
             ' with empty fields.
             If strWData.Length > 0 Then
                 strNowClaimKubun = ""
-                strNowClaimCretaeTime = ""
+                strNowClaimCreateTime = ""
                 intpos1 = strWData.IndexOf("<claim:information claim:status=")
                 ' A match at index 0 counts as absent here, as in every later IndexOf test of this
                 ' function.
@@ -189,7 +189,7 @@ Module basORCA_Claim_KanjyaAdd
                     intpos1 = strWData.IndexOf("claim:registTime=", intpos1 + 1)
                     If intpos1 > 0 Then
                         intpos2 = strWData.IndexOf("""", intpos1 + 18)
-                        strNowClaimCretaeTime = strWData.Substring(intpos1 + 18, intpos2 - intpos1 - 18).Trim
+                        strNowClaimCreateTime = strWData.Substring(intpos1 + 18, intpos2 - intpos1 - 18).Trim
                     End If
 
                 End If
@@ -215,12 +215,12 @@ Module basORCA_Claim_KanjyaAdd
                             intpos2 = strWData.IndexOf("claimA:admitFlag=", intpos1 + 1)
                             ' The offset 18 is "claimA:orderTime=" plus its quote; the other
                             ' spelling, "oderTime=", is one character shorter, so it uses 17.
-                            strNowClaimCretaeTime = strWData.Substring(intpos1 + 18, intpos2 - intpos1 - 18 - 2).Trim
+                            strNowClaimCreateTime = strWData.Substring(intpos1 + 18, intpos2 - intpos1 - 18 - 2).Trim
                         Else
                             intpos2 = strWData.IndexOf("claimA:admitFlag=", intpos1 + 1)
-                            strNowClaimCretaeTime = strWData.Substring(intpos1 + 17, intpos2 - intpos1 - 17 - 2).Trim
+                            strNowClaimCreateTime = strWData.Substring(intpos1 + 17, intpos2 - intpos1 - 17 - 2).Trim
                         End If
-                        strNowClaimCretaeTime = strNowClaimCretaeTime.Replace("T", "")
+                        strNowClaimCreateTime = strNowClaimCreateTime.Replace("T", "")
 
 
                     End If
