@@ -54,15 +54,15 @@ Module basORCA_Claim_KanjyaAdd
     End Function
     '****************************************************************
     '*  機能      :ファイルの書込
-    '*  返り値    :
+    '*  返り値    :0=正常 0以外=異常
     '*  機能説明  :
     '*  備考      :
     '****************************************************************
-    Function Put_OutFile() As String
+    Function Put_OutFile() As Integer
         Dim ioFile As IO.StreamWriter = Nothing
         Dim intRtn As Integer = 0
         Dim strFilePath As String = ""
-        Dim strWriteData, strWBirth, strWKana, strWsex As String
+        Dim strWBirth, strWKana, strWsex As String
 
         strWsex = ""
         strWBirth = ""
